@@ -97,7 +97,7 @@ Public Class frmMain
             '検索条件を指定してサーチする
             'objectCategory=Person objectClass=Userはユーザー/表示名で必要
             'objectClass=Userは無効ユーザーなども含んでしまう
-            searcher.Filter = String.Format("(&(objectCategory=Person) (objectClass=User))")
+            searcher.Filter = String.Format("(&(objectCategory=Person)(objectClass=User))")
             '一度に取得する件数を増やす
             searcher.PageSize = 1000
             '検索結果をSearchResultCollectionに格納する
@@ -145,13 +145,13 @@ Public Class frmMain
             Application.DoEvents()
             '実行前にプログレスバー準備
             statusProgress.Minimum = 1
-            ' With no results, Maximum becomes 0, which pulls Minimum down to 0, and setting Value
-            ' to 1 then throws into the Catch.
+            ' With no results, Maximum becomes 0, which pulls Minimum down to 0, so Value starts
+            ' at Minimum.
             statusProgress.Maximum = colResult.Count
             statusProgress.Step = 1
             ' Value starts at 1 and each user adds 1, so with 500 users the bar is full after 499
             ' steps and the last step stays at Maximum.
-            statusProgress.Value = 1
+            statusProgress.Value = statusProgress.Minimum
             statusProgress.Visible = True
             Application.DoEvents()
 
@@ -205,7 +205,6 @@ Public Class frmMain
 
                 '取得データをデータテーブルに追加
                 dtList.Rows.Add(drRow)
-                dentry.Close()
 
                 'プログレスバー1ステップ進める
                 statusProgress.PerformStep()

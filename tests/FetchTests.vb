@@ -1,0 +1,70 @@
+Public Class FetchTests
+
+    Private Const Sample As String = "cn=山田 太郎,dc=sample,dc=local"
+
+    <Fact>
+    Public Sub ToolbarFillsGridWithUsersOnly()
+        Using form As frmMain = Open()
+            Assert.Null(Answer(AddressOf form.toolADConnect.PerformClick))
+            Dim headers As New List(Of String)
+            For Each column As DataGridViewColumn In form.dgvADList.Columns
+                headers.Add(column.HeaderText)
+            Next
+            Assert.Equal("ユーザーID,表示名,姓,名,イニシャル,説明,事業所,電話番号,その他電話番号,メール," &
+                         "Webページ,その他Webページ,番地,私書箱,市区町村,都道府県,郵便番号,国コード,自宅," &
+                         "ポケットベル,その他のポケットベル,携帯電話,その他の携帯電話,FAX,その他のFAX,IP電話," &
+                         "その他のIP電話,メモ話,役職,部署,会社,上司", String.Join(",", headers))
+            Dim ids As New List(Of String)
+            For row As Integer = 0 To form.dgvADList.Rows.Count - 1
+                ids.Add(Cell(form, row, "ユーザーID"))
+            Next
+            ids.Sort()
+            Assert.Equal({"sato", "suzuki", "yamada"}, ids)
+            For row As Integer = 0 To form.dgvADList.Rows.Count - 1
+                Select Case Cell(form, row, "ユーザーID")
+                    Case "yamada"
+                        Assert.Equal("山田 太郎", Cell(form, row, "表示名"))
+                        Assert.Equal("千代田1-1", Cell(form, row, "番地"))
+                        Assert.Equal("1002", Cell(form, row, "その他のIP電話"))
+                        Assert.Equal("", Cell(form, row, "上司"))
+                    Case "suzuki"
+                        Assert.Equal(Sample, Cell(form, row, "上司"))
+                        Assert.Equal("総務部", Cell(form, row, "部署"))
+                End Select
+            Next
+            Assert.Equal("ユーザーリストの取得が完了しました。", form.statusLab.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SearchWithNoUsersEmptiesGrid()
+        Using form As frmMain = Open()
+            Assert.Null(Answer(AddressOf form.toolADConnect.PerformClick))
+            Try
+                Directory("stop")
+                Directory("start " & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "empty.ldif"))
+                Assert.Null(Answer(AddressOf form.toolADConnect.PerformClick))
+                Assert.Equal(0, form.dgvADList.Rows.Count)
+                Assert.Equal("ユーザーリストの取得が完了しました。", form.statusLab.Text)
+            Finally
+                Directory("stop")
+                Directory("start")
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NoServerShowsErrorAndKeepsRows()
+        Using form As frmMain = Open()
+            Assert.Null(Answer(AddressOf form.toolADConnect.PerformClick))
+            Try
+                Directory("stop")
+                Assert.Equal(frmMain.strMsgTitle, Answer(AddressOf form.toolADConnect.PerformClick))
+                Assert.Equal("認証サーバからのデータ取得に失敗しました。", form.statusLab.Text)
+                Assert.Equal(3, form.dgvADList.Rows.Count)
+            Finally
+                Directory("start")
+            End Try
+        End Using
+    End Sub
+End Class
