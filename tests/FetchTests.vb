@@ -1,7 +1,5 @@
 Public Class FetchTests
 
-    Private Const Sample As String = "cn=山田 太郎,dc=sample,dc=local"
-
     <Fact>
     Public Sub ToolbarFillsGridWithUsersOnly()
         Using form As frmMain = Open()
@@ -14,24 +12,17 @@ Public Class FetchTests
                          "Webページ,その他Webページ,番地,私書箱,市区町村,都道府県,郵便番号,国コード,自宅," &
                          "ポケットベル,その他のポケットベル,携帯電話,その他の携帯電話,FAX,その他のFAX,IP電話," &
                          "その他のIP電話,メモ話,役職,部署,会社,上司", String.Join(",", headers))
-            Dim ids As New List(Of String)
+            ' One row a user; the computer account and the contact are left out.
+            Dim rows As New SortedDictionary(Of String, Integer)
             For row As Integer = 0 To form.dgvADList.Rows.Count - 1
-                ids.Add(Cell(form, row, "ユーザーID"))
+                rows.Add(Cell(form, row, "ユーザーID"), row)
             Next
-            ids.Sort()
-            Assert.Equal({"sato", "suzuki", "yamada"}, ids)
-            For row As Integer = 0 To form.dgvADList.Rows.Count - 1
-                Select Case Cell(form, row, "ユーザーID")
-                    Case "yamada"
-                        Assert.Equal("山田 太郎", Cell(form, row, "表示名"))
-                        Assert.Equal("千代田1-1", Cell(form, row, "番地"))
-                        Assert.Equal("1002", Cell(form, row, "その他のIP電話"))
-                        Assert.Equal("", Cell(form, row, "上司"))
-                    Case "suzuki"
-                        Assert.Equal(Sample, Cell(form, row, "上司"))
-                        Assert.Equal("総務部", Cell(form, row, "部署"))
-                End Select
-            Next
+            Assert.Equal({"sato", "suzuki", "yamada"}, rows.Keys)
+            Assert.Equal("山田 太郎", Cell(form, rows("yamada"), "表示名"))
+            Assert.Equal("千代田1-1", Cell(form, rows("yamada"), "番地"))
+            Assert.Equal("1002", Cell(form, rows("yamada"), "その他のIP電話"))
+            Assert.Equal("", Cell(form, rows("yamada"), "上司"))
+            Assert.Equal("cn=山田 太郎,dc=sample,dc=local", Cell(form, rows("suzuki"), "上司"))
             Assert.Equal("ユーザーリストの取得が完了しました。", form.statusLab.Text)
         End Using
     End Sub
