@@ -176,25 +176,25 @@ Public Class frmMain
                 drRow("説明") = dentry.Properties("description").Value
                 drRow("事業所") = dentry.Properties("physicalDeliveryOfficeName").Value
                 drRow("電話番号") = dentry.Properties("telephoneNumber").Value
-                drRow("その他電話番号") = dentry.Properties("otherTelephone").Value
+                drRow("その他電話番号") = JoinValues(dentry.Properties("otherTelephone"))
                 drRow("メール") = dentry.Properties("mail").Value
                 drRow("Webページ") = dentry.Properties("wWWHomePage").Value
-                drRow("その他Webページ") = dentry.Properties("url").Value
+                drRow("その他Webページ") = JoinValues(dentry.Properties("url"))
                 drRow("番地") = dentry.Properties("streetAddress").Value
-                drRow("私書箱") = dentry.Properties("postOfficeBox").Value
+                drRow("私書箱") = JoinValues(dentry.Properties("postOfficeBox"))
                 drRow("市区町村") = dentry.Properties("l").Value
                 drRow("都道府県") = dentry.Properties("st").Value
                 drRow("郵便番号") = dentry.Properties("postalCode").Value
                 drRow("国コード") = dentry.Properties("countryCode").Value
                 drRow("自宅") = dentry.Properties("homePhone").Value
                 drRow("ポケットベル") = dentry.Properties("pager").Value
-                drRow("その他のポケットベル") = dentry.Properties("otherPager").Value
+                drRow("その他のポケットベル") = JoinValues(dentry.Properties("otherPager"))
                 drRow("携帯電話") = dentry.Properties("mobile").Value
-                drRow("その他の携帯電話") = dentry.Properties("otherMobile").Value
+                drRow("その他の携帯電話") = JoinValues(dentry.Properties("otherMobile"))
                 drRow("FAX") = dentry.Properties("facsimileTelephoneNumber").Value
-                drRow("その他のFAX") = dentry.Properties("otherFacsimileTelephoneNumber").Value()
+                drRow("その他のFAX") = JoinValues(dentry.Properties("otherFacsimileTelephoneNumber"))
                 drRow("IP電話") = dentry.Properties("ipPhone").Value
-                drRow("その他のIP電話") = dentry.Properties("otheripPhone").Value()
+                drRow("その他のIP電話") = JoinValues(dentry.Properties("otheripPhone"))
                 drRow("メモ話") = dentry.Properties("info").Value
                 drRow("役職") = dentry.Properties("title").Value
                 drRow("部署") = dentry.Properties("department").Value
@@ -211,6 +211,8 @@ Public Class frmMain
 
             Next
 
+            colResult.Dispose()
+            searcher.Dispose()
             dReader.Close()
 
             'データグリッドビューにデータセット
@@ -264,59 +266,85 @@ Public Class frmMain
 
                 ' Cells 0 to 31 follow the column order added in GetADList; adding or removing a
                 ' column there means changing this list too. No header line is written.
-                strWrite.Append(dgvADList.Rows(i).Cells(0).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(1).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(2).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(3).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(4).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(5).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(6).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(7).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(8).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(9).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(10).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(11).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(12).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(13).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(14).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(15).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(16).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(17).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(18).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(19).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(20).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(21).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(22).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(23).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(24).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(25).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(26).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(27).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(28).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(29).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(30).Value.ToString & "," & _
-                                dgvADList.Rows(i).Cells(31).Value.ToString & vbCrLf)
+                strWrite.Append(CsvField(dgvADList.Rows(i).Cells(0).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(1).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(2).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(3).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(4).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(5).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(6).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(7).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(8).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(9).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(10).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(11).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(12).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(13).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(14).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(15).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(16).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(17).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(18).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(19).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(20).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(21).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(22).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(23).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(24).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(25).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(26).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(27).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(28).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(29).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(30).Value) & "," & _
+                                CsvField(dgvADList.Rows(i).Cells(31).Value) & vbCrLf)
 
                 'プログレスバー1ステップ進める
                 statusProgress.PerformStep()
             Next
 
-            ' False overwrites an existing file; code page 932 (Shift_JIS) is used, so characters
-            ' outside that code page are not kept as they are.
-            Dim strFileName As String = sfdCsvFile.FileName
-            '保存先ファイルオープン
-            Dim swResult As New StreamWriter(strFileName, False, Encoding.GetEncoding(932))
-            statusLab.Text = "CSVファイルに保存しています…"
-            Application.DoEvents()
+            ' A file that can't be opened or written (in use, read-only, disk full) lands in the
+            ' Catch, as in GetADList.
+            Try
+                ' False overwrites an existing file; code page 932 (Shift_JIS) is used, so characters
+                ' outside that code page are not kept as they are.
+                Dim strFileName As String = sfdCsvFile.FileName
+                '保存先ファイルオープン
+                Using swResult As New StreamWriter(strFileName, False, Encoding.GetEncoding(932))
+                    statusLab.Text = "CSVファイルに保存しています…"
+                    Application.DoEvents()
 
-            'csvデータを書き込み
-            swResult.Write(strWrite.ToString)
-            'ファイルクローズ
-            swResult.Dispose()
-            statusProgress.Visible = False
+                    'csvデータを書き込み
+                    swResult.Write(strWrite.ToString)
+                    'ファイルクローズ
+                End Using
+                statusProgress.Visible = False
 
-            statusLab.Text = "CSVファイルへの保存が完了しました。"
-            Application.DoEvents()
+                statusLab.Text = "CSVファイルへの保存が完了しました。"
+                Application.DoEvents()
+
+            Catch ex As Exception
+                MessageBox.Show(ex.Message, strMsgTitle, MessageBoxButtons.OK)
+                statusProgress.Visible = False
+                statusLab.Text = "CSVファイルへの保存に失敗しました。"
+                Application.DoEvents()
+            End Try
         End If
     End Sub
+
+    '複数の値を持つ属性は、値を「;」でつないだ文字列にする
+    Private Function JoinValues(ByVal values As System.DirectoryServices.PropertyValueCollection) As String
+        Dim arrValues(values.Count - 1) As Object
+        values.CopyTo(arrValues, 0)
+        Return String.Join(";", arrValues)
+    End Function
+
+    'カンマ・ダブルクォート・改行を含む値は、ダブルクォートを二重にして全体をダブルクォートで囲む
+    Private Function CsvField(ByVal value As Object) As String
+        Dim strValue As String = value.ToString
+        If strValue.IndexOfAny(New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}) < 0 Then
+            Return strValue
+        End If
+        Return """" & strValue.Replace("""", """""") & """"
+    End Function
 End Class

@@ -21,6 +21,8 @@ Public Class FetchTests
             Assert.Equal("山田 太郎", Cell(form, rows("yamada"), "表示名"))
             Assert.Equal("千代田1-1", Cell(form, rows("yamada"), "番地"))
             Assert.Equal("1002", Cell(form, rows("yamada"), "その他のIP電話"))
+            ' Each value of a multi-valued attribute, in the server's order.
+            Assert.Equal("03-1234-5679;03-1234-5677", Cell(form, rows("yamada"), "その他電話番号"))
             Assert.Equal("", Cell(form, rows("yamada"), "上司"))
             Assert.Equal("cn=山田 太郎,dc=sample,dc=local", Cell(form, rows("suzuki"), "上司"))
             Assert.Equal("ユーザーリストの取得が完了しました。", form.statusLab.Text)

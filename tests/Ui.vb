@@ -12,19 +12,27 @@ Friend Module Ui
     End Function
 
     ''' <summary>
-    ''' Runs the action while a timer answers the first other window that opens, with its accept
-    ''' button or by closing it; returns that window's title, or Nothing if none opened.
+    ''' Runs the action while a timer answers each other window that opens, with its accept button
+    ''' if asked and it has one, else by closing it; returns the last one's title, or Nothing if
+    ''' none opened.
     ''' </summary>
     Function Answer(action As Action, Optional accept As Boolean = False) As String
         Dim title As String = Nothing
+        Dim answered As New List(Of Form)
         Dim timer As New Timer With {.Interval = 300}
         AddHandler timer.Tick,
             Sub()
                 For Each window As Form In Application.OpenForms
-                    If TypeOf window IsNot frmMain Then
-                        timer.Stop()
+                    If TypeOf window IsNot frmMain AndAlso Not answered.Contains(window) Then
+                        answered.Add(window)
                         title = window.Text
-                        If accept Then window.AcceptButton.PerformClick() Else window.Close()
+                        ' Posted, so that this tick ends and the next one can answer a window that the
+                        ' click opens.
+                        If accept AndAlso window.AcceptButton IsNot Nothing Then
+                            window.BeginInvoke(New MethodInvoker(AddressOf window.AcceptButton.PerformClick))
+                        Else
+                            window.Close()
+                        End If
                         Exit For
                     End If
                 Next
