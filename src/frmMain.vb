@@ -97,7 +97,7 @@ Public Class frmMain
             '検索条件を指定してサーチする
             'objectCategory=Person objectClass=Userはユーザー/表示名で必要
             'objectClass=Userは無効ユーザーなども含んでしまう
-            searcher.Filter = String.Format("(&(objectCategory=Person)(objectClass=User))")
+            searcher.Filter = "(&(objectCategory=Person)(objectClass=User))"
             '一度に取得する件数を増やす
             searcher.PageSize = 1000
             '検索結果をSearchResultCollectionに格納する
