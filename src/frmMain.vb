@@ -308,9 +308,8 @@ Public Class frmMain
             Try
                 ' False overwrites an existing file; code page 932 (Shift_JIS) is used, so characters
                 ' outside that code page are not kept as they are.
-                Dim strFileName As String = sfdCsvFile.FileName
                 '保存先ファイルオープン
-                Using swResult As New StreamWriter(strFileName, False, Encoding.GetEncoding(932))
+                Using swResult As New StreamWriter(sfdCsvFile.FileName, False, Encoding.GetEncoding(932))
                     statusLab.Text = "CSVファイルに保存しています…"
                     Application.DoEvents()
 
